@@ -189,7 +189,7 @@ relink3:
             ' InStr is 1-based, so Substring(0, i - 1) keeps everything before the NUL, e.g. "ABC"
             ' & NUL & spaces gives i = 4 and "ABC". This relies on idnReply writing a NUL. With
             ' none, i is 0 and Substring throws.
-            i = InStr(Instring, Chr$(0))
+            i = InStr(Instring, Chr(0))
             Instring = Instring.Substring(0, i - 1)
             ' NewIDN was read right after the revision, MAC and serial were written. Matching it
             ' after the second reboot shows those values survived the reboot.
@@ -250,7 +250,7 @@ relink3:
         Else
             ' The server name is passed NUL-terminated to initEth488, and a return of 1 is treated
             ' the same as 0.
-            server = server & Chr$(0)
+            server = server & Chr(0)
             ErrorCode = initEth488(server)
             If ErrorCode = 1 Then ErrorCode = 0
             If ErrorCode <> 0 Then
@@ -267,7 +267,7 @@ relink3:
                     txtError.Visible = True
                     Beep()
                 Else
-                    i = InStr(Instring, Chr$(0))
+                    i = InStr(Instring, Chr(0))
                     Instring = Instring.Substring(0, i - 1)
                     txtSvrResp.Text = Instring
                     txtSvrResp.Refresh()
@@ -422,7 +422,7 @@ relink3:
         ' Buffers passed to the link routines are preset to these 100 spaces so the callee has
         ' room to write its reply.
         SPACE80S = Space(100)
-        NewLine = Chr$(13) & Chr$(10)
+        NewLine = Chr(13) & Chr(10)
         txtModel.Text = ("Firmware Update for Contoso Model ") & Str(CDbl("4872"))
         txtRev.Text = RevDate
         txtError.Text = ""
@@ -466,7 +466,7 @@ relink3:
         txtError.Visible = False
         ' A line feed is appended before the write. A response is read only for commands
         ' containing "?".
-        wrtout = Outstring & Chr$(10)             'add a line feed to the string
+        wrtout = Outstring & Chr(10)             'add a line feed to the string
         outcnt = 8
         ErrorCode = device_write(udlink, outcnt, wrtout)
         If ErrorCode <> 0 Then
@@ -573,7 +573,7 @@ relink3:
             If i = HFileCnt - 1 Then Exit For
             hstr = hstr + ":"
         Next
-        hstr = hstr & Chr$(0)
+        hstr = hstr & Chr(0)
         ErrorCode = flash_websvc(hstr)
         If ErrorCode <> 0 Then
             txtResults.Text = ""
@@ -725,7 +725,7 @@ relink3:
             ' CurRev is a 7-character buffer. Substring(2) keeps its last five characters and Mid$
             ' adds ".03", giving 8 characters before the NUL terminator.
             PartNum = CurRev.Substring(2) & Mid$("00.03", 3, 3) 'Substitute new revision string in base string
-            PartNum = PartNum & Chr$(0)                         'Add <NUL> terminator
+            PartNum = PartNum & Chr(0)                         'Add <NUL> terminator
             ErrorCode = fw_revision(1, PartNum)                                          'Write new revision string to device
             If ErrorCode <> 0 Then
                 txtError.Text = "Device revision write Error" & Str(ErrorCode)
@@ -749,7 +749,7 @@ relink3:
                     Else
                         Instring = SPACE80S
                         ErrorCode = idnReply(Instring)                             'Reads the new ID reply string from device
-                        i = InStr(Instring, Chr$(0))                        'Deletes the trailing NUL
+                        i = InStr(Instring, Chr(0))                        'Deletes the trailing NUL
                         Instring = Instring.Substring(0, i - 1)
                         txtSvrResp.Text = Instring
                         NewIDN = Instring
