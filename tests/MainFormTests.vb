@@ -80,6 +80,11 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub HelpOpensTheHelpFile()
+        form.HelpButton.PerformClick()
+    End Sub
+
+    <Fact>
     Public Sub ExitWithUnsavedChangesOnlyWarns()
         form._configChangedFlag = 1
         form.cmdExit.PerformClick()
