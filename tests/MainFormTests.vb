@@ -1,9 +1,3 @@
-Imports System.IO
-Imports System.Threading
-Imports Xunit.Abstractions
-Imports Xunit.Sdk
-Imports M4872_AUpdate
-
 ''' <summary>
 ''' Each test drives MainForm as a user does, through the stand-ins in stubs/. The simulated unit
 ''' lives as long as the test run, so the tests run in the order written and Program Flash,
