@@ -82,17 +82,15 @@ static short value(int action, char *buffer, char *field)
     } else {
         size_t n = strlen(buffer);
         while (n > 0 && buffer[n - 1] == ' ') n--;
-        if (n >= FIELD) n = FIELD - 1;
-        memcpy(field, buffer, n);
-        field[n] = '\0';
+        snprintf(field, FIELD, "%.*s", (int)n, buffer);
     }
     return 0;
 }
 
 static int *find_link(int link)
 {
-    for (int i = 0; i < MAX_LINKS; i++)
-        if (link != 0 && links[i] == link) return &links[i];
+    for (int i = 0; link != 0 && i < MAX_LINKS; i++)
+        if (links[i] == link) return &links[i];
     return NULL;
 }
 
