@@ -376,7 +376,7 @@ relink3:
             If udlink Then
                 destroy_link(udlink)
                 udlink = 0
-                Mesg.Visible = False
+                If Mesg IsNot Nothing Then Mesg.Visible = False
             End If
             If budlink Then
                 destroy_link(budlink)
@@ -493,7 +493,7 @@ relink3:
                 Dim Sptr As Short
                 Sptr = InStr(Instring, vbLf)
                 If Sptr Then
-                    Instring = Instring.Substring(Sptr - 1)
+                    Instring = Instring.Substring(0, Sptr - 1)
                 End If
             End If
         End If
@@ -580,7 +580,7 @@ relink3:
             txtError.Text = "Webservice flash save error" & Str(ErrorCode) & " - Retry."
             txtError.Visible = True
             Beep()
-            cmdHTML.Enabled = False
+            If cmdHTML IsNot Nothing Then cmdHTML.Enabled = False
         Else
             txtResults.Text = "Factory HTML pages sucessfully loaded into flash."
             txtResults.Refresh()
@@ -634,7 +634,7 @@ relink3:
         txtSvrResp.Text = ""
         If udlink Then          'Destroys the device's VXI-11 link - if it exists
             destroy_link(udlink)
-            ld.Visible = False
+            If ld IsNot Nothing Then ld.Visible = False
             udlink = 0
         End If
         If budlink Then         'Destroys the device's VXI-11 link - if it exists
@@ -749,15 +749,21 @@ relink3:
                     Else
                         Instring = SPACE80S
                         ErrorCode = idnReply(Instring)                             'Reads the new ID reply string from device
-                        i = InStr(Instring, Chr(0))                        'Deletes the trailing NUL
-                        Instring = Instring.Substring(0, i - 1)
-                        txtSvrResp.Text = Instring
-                        NewIDN = Instring
-                        _configChangedFlag = 1
-                        MsgSentFlg = 1
-                        ' Reached only when the revision, MAC and serial writes all succeed.
-                        ' cmdLdFlash stops unless it sees 3.
-                        UpdateState = 3
+                        If ErrorCode <> 0 Then
+                            txtError.Text = "Read ID string error" & Str(ErrorCode) & " - Retry or Relink"
+                            txtError.Visible = True
+                            Beep()
+                        Else
+                            i = InStr(Instring, Chr(0))                        'Deletes the trailing NUL
+                            Instring = Instring.Substring(0, i - 1)
+                            txtSvrResp.Text = Instring
+                            NewIDN = Instring
+                            _configChangedFlag = 1
+                            MsgSentFlg = 1
+                            ' Reached only when the revision, MAC and serial writes and the ID
+                            ' string read all succeed. cmdLdFlash stops unless it sees 3.
+                            UpdateState = 3
+                        End If
                     End If
                 End If
             End If

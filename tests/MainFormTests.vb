@@ -91,6 +91,11 @@ Public Class MainFormTests
         form.combSrvrs.Text = DefaultIP
         form.Relink()
         Assert.NotEqual(0, form.budlink)
+        ' A device link still open in udlink is closed before the new link is made.
+        form.udlink = form.budlink
+        form.Relink()
+        Assert.Equal(0, form.udlink)
+        Assert.NotEqual(0, form.budlink)
         ' The first tick only clears the flag that Relink set; the second probes the link.
         form.ErrorCode = 99
         form.Timer2.Interval = 50
