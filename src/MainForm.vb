@@ -244,7 +244,7 @@ relink3:
             txtError.Text = "No server selected - Select server and Retry"
             txtError.Visible = True
             Beep()
-        ElseIf server <> "169.254.48.72" Then
+        ElseIf server <> DefaultIP Then
             mesg = MsgBox("Use LAN Reset button to reset IP adress to default IP before starting this update", 0, "Wrong IP address to start update process")
             Call Beep()
         Else
@@ -300,7 +300,7 @@ relink3:
                         txtSvrResp.Text = txtSvrResp.Text & NewLine & "Mac Address = " & macaddr
                         txtSvrResp.Refresh()
                         '*** Starting a comparison of date codes on current, new FW
-                        sfirm = Val("200227")
+                        sfirm = Val(NewRelDate)
                         ' Numeric comparison, where a larger date code means newer firmware. An
                         ' equal code still enables Program Flash so the unit can be reprogrammed.
                         ' Only a newer code leaves the button disabled.
@@ -392,9 +392,8 @@ relink3:
         Dim hndParentwin As Integer
         hndParentwin = Me.Handle.ToInt32
         Dim playLink As String
-        Dim mesgNum As Object
         playLink = "4872_Update_Help.chm"
-        ret = HtmlHelp(hndParentwin, playLink, mesgNum, 0)
+        ret = HtmlHelp(hndParentwin, playLink, HH_DISPLAY_TOPIC, 0)
     End Sub
 
     Private Sub frm1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -423,7 +422,7 @@ relink3:
         ' room to write its reply.
         SPACE80S = Space(100)
         NewLine = Chr(13) & Chr(10)
-        txtModel.Text = ("Firmware Update for Contoso Model ") & Str(CDbl("4872"))
+        txtModel.Text = ("Firmware Update for Contoso Model ") & Str(CDbl(MODEL))
         txtRev.Text = RevDate
         txtError.Text = ""
         txtResults.Text = ""
@@ -434,7 +433,7 @@ relink3:
         txtResults.Enabled = True
         txtError.Enabled = False
         POvalue = 0
-        combSrvrs.Items.Insert(0, "169.254.48.72")
+        combSrvrs.Items.Insert(0, DefaultIP)
     End Sub
     Private Sub txtAddr_Change()
         Dim mesg As Object
@@ -461,7 +460,6 @@ relink3:
 
         Dim wrtout As String
         Dim outcnt, ReadBuff As Integer
-        Dim WaitRead As Short
         Dim ReadLen As Integer
         txtError.Visible = False
         ' A line feed is appended before the write. A response is read only for commands
@@ -477,11 +475,10 @@ relink3:
             txtError.Visible = False
             MsgSentFlg = 1
             If InStr(Outstring, "?") Then
-                WaitRead = 10
                 ReadBuff = 128
                 Instring = SPACE80S
                 ReadLen = Len(Instring)
-                ErrorCode = device_read(udlink, ReadBuff, Instring, ReadLen, CByte(Str(WaitRead)))
+                ErrorCode = device_read(udlink, ReadBuff, Instring, ReadLen, LineFeed)
                 If ErrorCode <> 0 Then
                     txtError.Text = "Device Read Error" & Str(ErrorCode)
                     txtError.Visible = True
@@ -506,7 +503,7 @@ relink3:
 
         ' The boot image, program space 0 and the blank image for program space 1 are written in
         ' this order. Each write runs only if the previous one succeeded.
-        BinFile = "M8013ABoot.bin"
+        BinFile = BootFile
         ErrorCode = flash_file(-1, BinFile)
         If ErrorCode <> 0 Then
             txtError.Text = "Boot Block Program Error" & Str(ErrorCode) & " File missing or not found"
@@ -516,7 +513,7 @@ relink3:
         Else
             txtResults.Text = "Programming Factory Code Sector with revision 00.03"
             Call txtResults.Refresh()
-            BinFile = "M4872Rel03.bin"
+            BinFile = NewRelFile
             ErrorCode = flash_file(100, BinFile)
             If ErrorCode <> 0 Then
                 txtError.Text = "Program space 0 Program Error" & Str(ErrorCode) & ".  M4872Rel03.bin file missing or not found"
@@ -651,7 +648,7 @@ relink3:
             txtError.Text = "No server IP in combSrvrs.text"
             txtError.Visible = True
             Call Beep()
-        ElseIf serv <> "169.254.48.72" Then
+        ElseIf serv <> DefaultIP Then
             mesg = MsgBox("Use LAN Reset button to reset IP adress to default IP before starting this update", 0, "Wrong IP address to start update process")
             Call Beep()
         Else                                    'Else links to server
@@ -724,7 +721,7 @@ relink3:
         Else
             ' CurRev is a 7-character buffer. Substring(2) keeps its last five characters and Mid$
             ' adds ".03", giving 8 characters before the NUL terminator.
-            PartNum = CurRev.Substring(2) & Mid$("00.03", 3, 3) 'Substitute new revision string in base string
+            PartNum = CurRev.Substring(2) & Mid$(NewRevNum, 3, 3) 'Substitute new revision string in base string
             PartNum = PartNum & Chr(0)                         'Add <NUL> terminator
             ErrorCode = fw_revision(1, PartNum)                                          'Write new revision string to device
             If ErrorCode <> 0 Then

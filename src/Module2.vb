@@ -1,5 +1,5 @@
 Module Module2
-    Private Const HH_DISPLAY_TOPIC As Short = &H0
+    Public Const HH_DISPLAY_TOPIC As Short = &H0
     Private Const HH_SET_WIN_TYPE As Short = &H4
     Private Const HH_GET_WIN_TYPE As Short = &H5
     Private Const HH_GET_WIN_HANDLE As Short = &H6
