@@ -33,7 +33,7 @@ Partial Class MainForm
 	Public WithEvents combSrvrs As System.Windows.Forms.ComboBox
 	Public WithEvents cmdLink As System.Windows.Forms.Button
 	Public WithEvents frmCtlrAddr As System.Windows.Forms.GroupBox
-	Public WithEvents HelpButton As System.Windows.Forms.Button
+	Public WithEvents cmdHelp As System.Windows.Forms.Button
 	Public WithEvents txtRev As System.Windows.Forms.TextBox
 	Public WithEvents txtError As System.Windows.Forms.TextBox
 	Public WithEvents txtResults As System.Windows.Forms.TextBox
@@ -54,7 +54,7 @@ Partial Class MainForm
 		Me.cmdFindSrvrs = New System.Windows.Forms.Button()
 		Me.combSrvrs = New System.Windows.Forms.ComboBox()
 		Me.cmdLink = New System.Windows.Forms.Button()
-		Me.HelpButton = New System.Windows.Forms.Button()
+		Me.cmdHelp = New System.Windows.Forms.Button()
 		Me.txtResults = New System.Windows.Forms.TextBox()
 		Me.cmdExit = New System.Windows.Forms.Button()
 		Me.txtModel = New System.Windows.Forms.TextBox()
@@ -160,19 +160,19 @@ Partial Class MainForm
 		Me.ToolTip1.SetToolTip(Me.cmdLink, "Creates VXI-11 link to selected server")
 		Me.cmdLink.UseVisualStyleBackColor = False
 		'
-		'HelpButton
+		'cmdHelp
 		'
-		Me.HelpButton.BackColor = System.Drawing.SystemColors.Control
-		Me.HelpButton.Cursor = System.Windows.Forms.Cursors.Default
-		Me.HelpButton.ForeColor = System.Drawing.SystemColors.ControlText
-		Me.HelpButton.Location = New System.Drawing.Point(551, 110)
-		Me.HelpButton.Name = "HelpButton"
-		Me.HelpButton.RightToLeft = System.Windows.Forms.RightToLeft.No
-		Me.HelpButton.Size = New System.Drawing.Size(115, 32)
-		Me.HelpButton.TabIndex = 5
-		Me.HelpButton.Text = "Help"
-		Me.ToolTip1.SetToolTip(Me.HelpButton, "Displays help file")
-		Me.HelpButton.UseVisualStyleBackColor = False
+		Me.cmdHelp.BackColor = System.Drawing.SystemColors.Control
+		Me.cmdHelp.Cursor = System.Windows.Forms.Cursors.Default
+		Me.cmdHelp.ForeColor = System.Drawing.SystemColors.ControlText
+		Me.cmdHelp.Location = New System.Drawing.Point(551, 110)
+		Me.cmdHelp.Name = "cmdHelp"
+		Me.cmdHelp.RightToLeft = System.Windows.Forms.RightToLeft.No
+		Me.cmdHelp.Size = New System.Drawing.Size(115, 32)
+		Me.cmdHelp.TabIndex = 5
+		Me.cmdHelp.Text = "Help"
+		Me.ToolTip1.SetToolTip(Me.cmdHelp, "Displays help file")
+		Me.cmdHelp.UseVisualStyleBackColor = False
 		'
 		'txtResults
 		'
@@ -328,7 +328,7 @@ Partial Class MainForm
 		Me.Controls.Add(Me.frmSetup)
 		Me.Controls.Add(Me.ServerResponseGroup)
 		Me.Controls.Add(Me.frmCtlrAddr)
-		Me.Controls.Add(Me.HelpButton)
+		Me.Controls.Add(Me.cmdHelp)
 		Me.Controls.Add(Me.txtRev)
 		Me.Controls.Add(Me.txtError)
 		Me.Controls.Add(Me.frmResults)

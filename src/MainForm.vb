@@ -2,7 +2,7 @@ Imports System.Threading
 
 Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
-    Dim CmdStr, SPACE80S As String
+    Dim CmdStr, Spaces100 As String
     Public Linknum As Integer
     Public LinknumI As Integer
     Dim server As String
@@ -41,7 +41,7 @@ Partial Friend Class MainForm
         Call txtSvrResp.Refresh()
         txtResults.Text = "FindServers: Wait while looking for VXI-11 Interfaces"
         Call txtResults.Refresh()
-        server = SPACE80S
+        server = Spaces100
         numsrvrs = findVXIserver(0, server)
         If numsrvrs = -1 Then
             txtError.Text = "Find Server Error" & Str$(ErrorCode) & " - Retry"
@@ -179,7 +179,7 @@ relink3:
         Call txtResults.Refresh()
         Tdelay(1)
         ' * Read ID string"
-        Instring = SPACE80S
+        Instring = Spaces100
         ErrorCode = idnReply(Instring)
         If ErrorCode <> 0 Then
             txtError.Text = "Read ID string error" & Str$(ErrorCode) & " - Retry or Relink"
@@ -226,7 +226,7 @@ relink3:
     End Sub
     Private Sub cmdLink_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLink.Click
 
-        Dim i, iptr, sfirm, PartNum As Object
+        Dim i, curfirm, sfirm, PartNum As Object
         Dim mesg As Short
         txtError.Visible = False
         txtSvrResp.Text = ""
@@ -260,7 +260,7 @@ relink3:
                 Beep()
             Else
                 txtResults.Text = "Link created to server " & server
-                Instring = SPACE80S
+                Instring = Spaces100
                 ErrorCode = idnReply(Instring)
                 If ErrorCode <> 0 Then
                     txtError.Text = "Read ID string error" & Str$(ErrorCode) & " - Retry or Relink"
@@ -278,7 +278,7 @@ relink3:
                     Dim SplString() As String = Instring.Split(",")
                     PartNum = SplString(0)
                     SerNum = SplString(3)
-                    iptr = Val(SplString(4))
+                    curfirm = Val(SplString(4))
                     ' Only runs while no update is in progress and the ID string differs from the
                     ' one last seen. Repeated links to the same unit keep the MAC address and
                     ' OldIDN from the first read.
@@ -304,16 +304,16 @@ relink3:
                         ' Numeric comparison, where a larger date code means newer firmware. An
                         ' equal code still enables Program Flash so the unit can be reprogrammed.
                         ' Only a newer code leaves the button disabled.
-                        If sfirm > iptr Then
+                        If sfirm > curfirm Then
                             UpdateState = 1
                             txtResults.Text = "Current firmware needs updating"
                             txtResults.Text = txtResults.Text & NewLine & "Press Program Flash Button to update your unit"
                             cmdLdFlash.Enabled = True
-                        ElseIf sfirm = iptr Then
+                        ElseIf sfirm = curfirm Then
                             txtResults.Text = "Current firmware is already at date code " & Str(sfirm)
                             txtResults.Text = txtResults.Text & NewLine & "Press Exit to end this program"
                             cmdLdFlash.Enabled = True
-                        Else ' sfirm < iptr
+                        Else ' sfirm < curfirm
                             txtResults.Text = "Current firmware is newer than date code " & Str(sfirm)
                             txtResults.Text = txtResults.Text & NewLine & "Press Exit to end this program"
                         End If
@@ -387,13 +387,13 @@ relink3:
         End If
     End Sub
 
-    Private Sub cmdHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles HelpButton.Click
+    Private Sub cmdHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdHelp.Click
         Dim ret As Integer
         Dim hndParentwin As Integer
         hndParentwin = Me.Handle.ToInt32
-        Dim playLink As String
-        playLink = "4872_Update_Help.chm"
-        ret = HtmlHelp(hndParentwin, playLink, HH_DISPLAY_TOPIC, 0)
+        Dim helpFile As String
+        helpFile = "4872_Update_Help.chm"
+        ret = HtmlHelp(hndParentwin, helpFile, HH_DISPLAY_TOPIC, 0)
     End Sub
 
     Private Sub frm1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -420,7 +420,7 @@ relink3:
         lblLinkErr.Visible = False
         ' Buffers passed to the link routines are preset to these 100 spaces so the callee has
         ' room to write its reply.
-        SPACE80S = Space(100)
+        Spaces100 = Space(100)
         NewLine = Chr(13) & Chr(10)
         txtModel.Text = ("Firmware Update for Contoso Model ") & Str(CDbl(MODEL))
         txtRev.Text = RevDate
@@ -456,17 +456,17 @@ relink3:
         MsgSentFlg = 0
 
     End Sub
-    Private Sub Tout(ByRef udlink As Integer, ByRef Outstring As String)
+    Private Sub Tout(ByRef link As Integer, ByRef Outstring As String)
 
         Dim wrtout As String
-        Dim outcnt, ReadBuff As Integer
+        Dim wrtflags, ReadFlags As Integer
         Dim ReadLen As Integer
         txtError.Visible = False
         ' A line feed is appended before the write. A response is read only for commands
         ' containing "?".
         wrtout = Outstring & Chr(10)             'add a line feed to the string
-        outcnt = 8
-        ErrorCode = device_write(udlink, outcnt, wrtout)
+        wrtflags = 8
+        ErrorCode = device_write(link, wrtflags, wrtout)
         If ErrorCode <> 0 Then
             txtError.Text = "device Write Error" & Str(ErrorCode)
             txtError.Visible = True
@@ -475,10 +475,10 @@ relink3:
             txtError.Visible = False
             MsgSentFlg = 1
             If InStr(Outstring, "?") Then
-                ReadBuff = 128
-                Instring = SPACE80S
+                ReadFlags = 128
+                Instring = Spaces100
                 ReadLen = Len(Instring)
-                ErrorCode = device_read(udlink, ReadBuff, Instring, ReadLen, LineFeed)
+                ErrorCode = device_read(link, ReadFlags, Instring, ReadLen, LineFeed)
                 If ErrorCode <> 0 Then
                     txtError.Text = "Device Read Error" & Str(ErrorCode)
                     txtError.Visible = True
@@ -624,7 +624,7 @@ relink3:
     End Sub
     Public Sub Relink()
         Dim serv As String
-        Dim all, lnk As Short
+        Dim pad, sad As Short
         Dim mesg As Object
         Dim ld As Object
         txtError.Visible = False
@@ -654,7 +654,7 @@ relink3:
         Else                                    'Else links to server
             ' On success the new handle goes into budlink. A nonzero budlink is the only success
             ' test the reboot loops in cmdLdFlash use.
-            ErrorCode = create_link(serv, all, lnk, 0, LinknumI)
+            ErrorCode = create_link(serv, pad, sad, 0, LinknumI)
             If ErrorCode <> 0 Then                         'Warns and stops if  error
                 txtError.Text = "Create link to inst0 error" & Str(ErrorCode) & " - Retry"
                 txtError.Visible = True
@@ -678,7 +678,7 @@ relink3:
         ' call selected a server, which happens only when exactly one is found.
         combSrvrs.Text = ""
         combSrvrs.Items.Clear()
-        server = SPACE80S
+        server = Spaces100
         numsrvrs = findVXIserver(0, server)
         If numsrvrs = -1 Then
             txtError.Text = "Find Server Error" & Str$(ErrorCode) & " - Retry"
@@ -707,7 +707,7 @@ relink3:
         End If
     End Sub
     Private Sub cmdWrtRev()
-        Dim i As Object, PartNum As String
+        Dim i As Object, NewRev As String
         txtResults.Text = "Updating Revision level"
         Call txtResults.Refresh()
         Tdelay(1)
@@ -721,15 +721,15 @@ relink3:
         Else
             ' CurRev is a 7-character buffer. Substring(2) keeps its last five characters and Mid$
             ' adds ".03", giving 8 characters before the NUL terminator.
-            PartNum = CurRev.Substring(2) & Mid$(NewRevNum, 3, 3) 'Substitute new revision string in base string
-            PartNum = PartNum & Chr(0)                         'Add <NUL> terminator
-            ErrorCode = fw_revision(1, PartNum)                                          'Write new revision string to device
+            NewRev = CurRev.Substring(2) & Mid$(NewRevNum, 3, 3) 'Substitute new revision string in base string
+            NewRev = NewRev & Chr(0)                         'Add <NUL> terminator
+            ErrorCode = fw_revision(1, NewRev)                                          'Write new revision string to device
             If ErrorCode <> 0 Then
                 txtError.Text = "Device revision write Error" & Str(ErrorCode)
                 txtError.Visible = True
                 Beep()
             Else
-                txtResults.Text = "Revision " & PartNum & " sucessfully written to UUT"
+                txtResults.Text = "Revision " & NewRev & " sucessfully written to UUT"
                 ' The MAC address and serial number restored here are the ones read in cmdLink
                 ' before flashing.
                 ErrorCode = mac_address(1, macaddr)                                          'Write new mac number to device
@@ -744,7 +744,7 @@ relink3:
                         txtError.Visible = True
                         Beep()
                     Else
-                        Instring = SPACE80S
+                        Instring = Spaces100
                         ErrorCode = idnReply(Instring)                             'Reads the new ID reply string from device
                         If ErrorCode <> 0 Then
                             txtError.Text = "Read ID string error" & Str(ErrorCode) & " - Retry or Relink"

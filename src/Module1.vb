@@ -96,7 +96,7 @@ Module Module1
 
     Declare Function queryBusStatus Lib "VXI-11.dll" Alias "_queryBusStatus@12" (ByVal link As Integer, ByVal typ As Integer, ByRef result As Integer) As Short
 
-    Declare Function sendCmd Lib "VXI-11.dll" Alias "_sendCmd@8" (ByVal link As Integer, ByVal command_Renamed As String) As Short
+    Declare Function sendCmd Lib "VXI-11.dll" Alias "_sendCmd@8" (ByVal link As Integer, ByVal command As String) As Short
 
     Declare Function devPresent Lib "VXI-11.dll" Alias "_devPresent@16" (ByVal link As Integer, ByRef present As Integer, ByVal pad As Integer, ByVal sad As Integer) As Short
 

@@ -75,7 +75,7 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub HelpOpensTheHelpFile()
-        form.HelpButton.PerformClick()
+        form.cmdHelp.PerformClick()
     End Sub
 
     <Fact>
