@@ -226,7 +226,7 @@ relink3:
     End Sub
     Private Sub cmdLink_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdLink.Click
 
-        Dim i, curfirm, sfirm, PartNum As Object
+        Dim i, curfirm, sfirm As Object
         Dim mesg As Short
         txtError.Visible = False
         txtSvrResp.Text = ""
@@ -276,7 +276,6 @@ relink3:
                     ' date code. With fewer fields the indexing throws. A non-numeric field 3
                     ' fails the conversion to Integer.
                     Dim SplString() As String = Instring.Split(",")
-                    PartNum = SplString(0)
                     SerNum = SplString(3)
                     curfirm = Val(SplString(4))
                     ' Only runs while no update is in progress and the ID string differs from the
@@ -398,8 +397,6 @@ relink3:
 
     Private Sub frm1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
-        Dim hr As Short
-        Dim POvalue, gfreq As Object, glevel As Object, bg As Object
         Dim RevDate As String
         RevDate = "Revised 04-06-2020"
         HTMLFiles(0) = "404.html"
@@ -426,13 +423,9 @@ relink3:
         txtRev.Text = RevDate
         txtError.Text = ""
         txtResults.Text = ""
-        bg = "GPIB"
-        glevel = 0
-        gfreq = 0
         UpdateState = 0
         txtResults.Enabled = True
         txtError.Enabled = False
-        POvalue = 0
         combSrvrs.Items.Insert(0, DefaultIP)
     End Sub
     Private Sub txtAddr_Change()
